@@ -51,6 +51,28 @@ Module Main
         System.Windows.Forms.Application.Exit()
     End Sub
 
+    Private Splash As frmSplashScreen
+    Private WithEvents SplashTimer As System.Windows.Forms.Timer
+
+    ''' <summary>
+    ''' The start: the splash screen shows until the main window is up, then the application runs.
+    ''' </summary>
+    <STAThread()> _
+    Public Sub Main()
+        Splash = New frmSplashScreen
+        Splash.Show()
+        Splash.Refresh()
+        SplashTimer = New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+        RunApplication()
+    End Sub
+
+    Private Sub SplashTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles SplashTimer.Tick
+        If System.Windows.Forms.Application.OpenForms.OfType(Of frmMelbeLia)().Any(Function(f) f.Visible) Then
+            SplashTimer.Dispose()
+            Splash.Dispose()
+        End If
+    End Sub
+
     <STAThread()> _
     Public Sub RunApplication()
         ' Handlers are attached before the first form is created, so errors from its construction
