@@ -12,6 +12,10 @@ Public Module Ui
     ''' <summary>The texts of the message boxes shown, each answered with Answer.</summary>
     Public ReadOnly Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.OK
+    ''' <summary>Runs when a message box shows, before it is answered.</summary>
+    Public OnMessage As Action
+    ''' <summary>The values typed into the next settings dialog, which is then confirmed.</summary>
+    Public DialogInput() As String
 
     ''' <summary>Starts the UI thread at the first use.</summary>
     Private Sub Start()
@@ -41,7 +45,15 @@ Public Module Ui
             SyncLock Messages
                 Messages.Add(CStr(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
             End SyncLock
+            If OnMessage IsNot Nothing Then OnMessage()
             Box.DialogResult = Answer
+        Next
+        For Each Dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType.Name = "SettingsDialog" AndAlso f.Visible).ToList()
+            Dim Boxes = Dialog.Controls.OfType(Of TextBox)().ToList()
+            For i = 0 To Boxes.Count - 1
+                Boxes(i).Text = DialogInput(i)
+            Next
+            Dialog.DialogResult = DialogResult.OK
         Next
     End Sub
 
@@ -91,6 +103,23 @@ Public Module Ui
                     f.Close()
                     f.Dispose()
                 Next
+            End Sub)
+    End Sub
+
+    ''' <summary>A new main window, shown.</summary>
+    Friend Function OpenMainWindow() As frmMelbeLia
+        Return Run(Function()
+                       Dim Window As New frmMelbeLia
+                       Window.Show()
+                       Return Window
+                   End Function)
+    End Function
+
+    ''' <summary>Opens the window's connection as Signon_Login does, the licence check aside.</summary>
+    Friend Sub OpenConnection(ByVal Window As frmMelbeLia, ByVal User As String, ByVal Password As String)
+        Run(Sub()
+                Assert.True(CType(Member(Window, "AS400"), OBVOTIX.Connection.Database).Open(User, Password, False))
+                Window.GetType.GetField("UserID", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Window, User)
             End Sub)
     End Sub
 
