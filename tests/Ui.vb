@@ -123,9 +123,11 @@ Public Module Ui
             End Sub)
     End Sub
 
+    Private Const Admin As String = "Driver={PostgreSQL Unicode};Server=localhost;Port=5432;Database=pdjims;Uid=pdadmin;Pwd=pdadmin;"
+
     ''' <summary>Runs SQL on the server as its administrator.</summary>
     Public Sub Sql(ByVal Text As String, ByVal ParamArray Parameters() As Object)
-        Using Cn As New OdbcConnection("Driver={PostgreSQL Unicode};Server=localhost;Port=5432;Database=pdjims;Uid=pdadmin;Pwd=pdadmin;"), Cmd As New OdbcCommand(Text, Cn)
+        Using Cn As New OdbcConnection(Admin), Cmd As New OdbcCommand(Text, Cn)
             Cn.Open()
             For Each p In Parameters
                 Cmd.Parameters.AddWithValue("", p)
@@ -133,6 +135,14 @@ Public Module Ui
             Cmd.ExecuteNonQuery()
         End Using
     End Sub
+
+    ''' <summary>The first value of a query run as the server's administrator.</summary>
+    Public Function Scalar(ByVal Text As String) As Integer
+        Using Cn As New OdbcConnection(Admin), Cmd As New OdbcCommand(Text, Cn)
+            Cn.Open()
+            Return CInt(Cmd.ExecuteScalar())
+        End Using
+    End Function
 
     ''' <summary>A user profile: a login role with this password.</summary>
     Public Sub Role(ByVal Name As String, ByVal Password As String)
