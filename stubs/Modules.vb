@@ -32,13 +32,22 @@ Friend Class RowsWindow
         End If
     End Sub
 
+    ''' <summary>A search window stays open beside the program; an edit window is modal, so the caller goes on after the edit.</summary>
     Friend Shared Sub Open(ByVal Title As String, ByVal SQL As String, ByVal Parameters() As Object, Optional ByVal TableName As String = Nothing, Optional ByVal Keys() As String = Nothing)
-        Call New RowsWindow(Title, SQL, Parameters, TableName, Keys).Show()
+        Dim Window As New RowsWindow(Title, SQL, Parameters, TableName, Keys)
+        If TableName Is Nothing Then
+            Window.Show()
+        Else
+            Window.ShowDialog()
+            Window.Dispose()
+        End If
     End Sub
 
     Private Sub SaveRows()
         Grid.EndEdit()
-        BindingContext(Table).EndCurrentEdit()
+        For Each Row As DataRow In Table.Rows
+            Row.EndEdit()
+        Next
         Dim Columns = Table.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray()
         For Each Row In Table.Rows.Cast(Of DataRow)().Where(Function(r) r.RowState = DataRowState.Modified OrElse r.RowState = DataRowState.Added)
             Dim Values = Columns.Select(Function(c) Row(c)).ToList()

@@ -306,14 +306,13 @@ Friend Class SettingsDialog
 
 End Class
 
-''' <summary>Opens a file, folder or address as the desktop would, and keeps what it started.</summary>
+''' <summary>Opens a file, folder or address with the desktop's opener (xdg-open), and keeps what it started.</summary>
 Friend Module Desktop
 
     Friend ReadOnly Started As New List(Of Process)
 
     Friend Sub Open(ByVal Target As String)
-        Dim p = Process.Start(New ProcessStartInfo(Target) With {.UseShellExecute = True})
-        If p IsNot Nothing Then Started.Add(p)
+        Started.Add(Process.Start(New ProcessStartInfo("xdg-open", """" & Target & """") With {.UseShellExecute = False}))
     End Sub
 
 End Module

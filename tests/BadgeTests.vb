@@ -116,9 +116,9 @@ Public Class BadgeTests
             Dim Window = SignedOn("pduser1")
             Run(Sub() Window.bgSyncTables.RunWorkerAsync())
             Assert.True(WaitFor(Function() Not Window.bgSyncTables.IsBusy))
-            Assert.Equal(Count, Scalar("Select Count(*) From GALDEF.DEFSECUSR Join GALCRT.LAWADR On LAWRGS=SECLAWRGS Where SECNAM=LAWNAM And SECUSR Like 'sync%'"))
-            Assert.Equal(Count, Scalar("Select Count(Distinct SECUSR) From public.SYNCLOG"))
-            Assert.Equal(Count, Scalar("Select Count(*) From public.SYNCLOG"))
+            Assert.Equal(CStr(Count), Scalar("Select Count(*) From GALDEF.DEFSECUSR Join GALCRT.LAWADR On LAWRGS=SECLAWRGS Where SECNAM=LAWNAM And SECUSR Like 'sync%'"))
+            Assert.Equal(CStr(Count), Scalar("Select Count(Distinct SECUSR) From public.SYNCLOG"))
+            Assert.Equal(CStr(Count), Scalar("Select Count(*) From public.SYNCLOG"))
         Finally
             Sql("Drop Trigger SYNCLOG On GALDEF.DEFSECUSR")
         End Try

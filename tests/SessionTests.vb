@@ -121,19 +121,12 @@ Public Class SessionTests
         Assert.False(CBool(Member(Window, "HasSecurityTableEntry")))
     End Sub
 
-    ''' <summary>The steps of Signon_Login from the user information to the session tools.</summary>
-    Private Sub SecureAsSignOn()
-        Member(Window, "RefreshUserInformation")
-        Window.GetType.GetField("HasJudiciIntegratedAccess", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Window, RtvPgmAutMethod.RetrieveProgramAuth("JIADEF"))
-        Member(Window, "SecureMenus")
-    End Sub
-
     <Fact>
     Public Sub SecureMenus_FlagsAdminLibraryAndProgramAuthority()
         OpenConnection(Window, "pduser1", "secret1")
         Sql("Revoke Execute On Function GALDEF.JIADEF() From pduser1")
         Run(Sub()
-                SecureAsSignOn()
+                SecureAsSignOn(Window)
                 Assert.False(Window.mnuAppTechnicalSystemTablesEditCustomInformation.Enabled)
                 Assert.True(Window.mnuAppTechnicalSystemTablesEditSecurityGroups.Enabled AndAlso Window.mnuAppTechnicalSystemTablesEditMacros.Enabled)
                 Assert.True(Window.mnuAppPrintReportsCasesFiled.Enabled AndAlso Window.mnuAppTechnicalSystemTables.Enabled)
@@ -145,7 +138,7 @@ Public Class SessionTests
         Sql("Alter Schema GALNOT Rename To GALNOT_OFF")
         Try
             Run(Sub()
-                    SecureAsSignOn()
+                    SecureAsSignOn(Window)
                     Assert.True(Window.mnuAppTechnicalSystemTablesEditCustomInformation.Enabled AndAlso Window.mnuAppTechnicalSystemTablesEditMacros.Enabled)
                     Assert.False(Window.mnuAppTechnicalSystemTablesEditSecurityGroups.Enabled)
                     Assert.False(Window.mnuAppPrintNoticesNoticeGeneration.Enabled OrElse Window.tbrToolBarButtonNoticeGeneration.Enabled)
@@ -158,7 +151,7 @@ Public Class SessionTests
         End Try
         Sql("Delete From GALDEF.DEFSECUSR Where SECUSR='pduser1'")
         Run(Sub()
-                SecureAsSignOn()
+                SecureAsSignOn(Window)
                 Assert.False(Window.mnuAppPrintReportsCasesFiled.Enabled OrElse Window.mnuAppPrintReportsCourtDocket.Enabled OrElse Window.mnuAppTechnicalSystemTables.Enabled)
             End Sub)
     End Sub
@@ -179,7 +172,7 @@ Public Class SessionTests
     Public Sub SignOff_ClosesSessionAndSavesPreference_RefusedWhileWindowsOpen()
         OpenConnection(Window, "pduser1", "secret1")
         Run(Sub()
-                SecureAsSignOn()
+                SecureAsSignOn(Window)
                 Window.signon.LoginBox.Enabled = False
                 Window.mnuAppPreferencesTaskNotificationSound.Checked = True
                 Dim Other As New Form
@@ -214,7 +207,7 @@ Public Class SessionTests
         OpenConnection(Window, "pduser2", "old2")
         DialogInput = {"new2"}
         Run(Sub()
-                SecureAsSignOn()
+                SecureAsSignOn(Window)
                 Window.mnuAppTechnicalOtherChangePassword.PerformClick()
             End Sub)
         Assert.Equal("Password changed.", LastMessage())

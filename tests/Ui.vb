@@ -14,13 +14,19 @@ Public Module Ui
     Public Answer As DialogResult = DialogResult.OK
     ''' <summary>Runs when a message box shows, before it is answered.</summary>
     Public OnMessage As Action
+    ''' <summary>Runs on each modal window of rows that shows, which is then closed.</summary>
+    Public OnEdit As Action(Of Form)
     ''' <summary>The values typed into the next settings dialog, which is then confirmed.</summary>
     Public DialogInput() As String
+
+    ''' <summary>What the desktop's opener (stubs/desktop/xdg-open) was asked to open.</summary>
+    Public ReadOnly DesktopLog As String = IO.Path.GetTempFileName()
 
     ''' <summary>Starts the UI thread at the first use.</summary>
     Private Sub Start()
         If Host IsNot Nothing Then Exit Sub
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\Talrazo Associates, Ltd", False)
+        Environment.SetEnvironmentVariable("DESKTOP_OPEN_LOG", DesktopLog)
         Environment.SetEnvironmentVariable("PATH", IO.Path.GetFullPath("../../../../stubs/desktop") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Dim Ready As New ManualResetEvent(False)
         Dim UiThread As New Thread(Sub()
@@ -54,6 +60,10 @@ Public Module Ui
                 Boxes(i).Text = DialogInput(i)
             Next
             Dialog.DialogResult = DialogResult.OK
+        Next
+        For Each Edit In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType.Name = "RowsWindow" AndAlso f.Modal AndAlso f.Visible).ToList()
+            If OnEdit IsNot Nothing Then OnEdit(Edit)
+            Edit.Close()
         Next
     End Sub
 
@@ -125,6 +135,13 @@ Public Module Ui
 
     Private Const Admin As String = "Driver={PostgreSQL Unicode};Server=localhost;Port=5432;Database=pdjims;Uid=pdadmin;Pwd=pdadmin;"
 
+    ''' <summary>The steps of Signon_Login from the user information to the secured menus.</summary>
+    Friend Sub SecureAsSignOn(ByVal Window As frmMelbeLia)
+        Member(Window, "RefreshUserInformation")
+        Window.GetType.GetField("HasJudiciIntegratedAccess", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Window, OBVOTIX.RtvPgmAutMethod.RetrieveProgramAuth("JIADEF"))
+        Member(Window, "SecureMenus")
+    End Sub
+
     ''' <summary>Runs SQL on the server as its administrator.</summary>
     Public Sub Sql(ByVal Text As String, ByVal ParamArray Parameters() As Object)
         Using Cn As New OdbcConnection(Admin), Cmd As New OdbcCommand(Text, Cn)
@@ -137,10 +154,10 @@ Public Module Ui
     End Sub
 
     ''' <summary>The first value of a query run as the server's administrator.</summary>
-    Public Function Scalar(ByVal Text As String) As Integer
+    Public Function Scalar(ByVal Text As String) As String
         Using Cn As New OdbcConnection(Admin), Cmd As New OdbcCommand(Text, Cn)
             Cn.Open()
-            Return CInt(Cmd.ExecuteScalar())
+            Return CStr(Cmd.ExecuteScalar())
         End Using
     End Function
 
