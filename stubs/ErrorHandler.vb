@@ -1,6 +1,6 @@
 ' Stand-in for the maker's OBVOTIX error reporting and contact functions. Mail goes out through
-' SmtpClient as the program's configuration sets it (here a pickup folder); the mail program and
-' the browser are the desktop's.
+' SmtpClient as the program's configuration (App.config, system.net/mailSettings) sets it, here a
+' pickup folder; the mail program and the browser are the desktop's.
 
 Public Class EmailEventArgs
     Inherits EventArgs
@@ -22,8 +22,13 @@ Public Module ErrorHandler
             Mail.Subject = "Error report: " & ex.GetType.Name
             Mail.Body = ex.ToString & vbCrLf & vbCrLf & "Data: " & CStr(Data) & vbCrLf & "System: " & Environment.OSVersion.ToString & ", " & Environment.MachineName & ", " & Environment.UserName
             RaiseEvent BeforeEmailSend(Nothing, New EmailEventArgs With {.Email = Mail})
-            Using Client As New Net.Mail.SmtpClient
-                If Client.PickupDirectoryLocation <> "" Then IO.Directory.CreateDirectory(Client.PickupDirectoryLocation)
+            ' Mono's SmtpClient does not read the program's mail settings itself.
+            Dim Settings = CType(Configuration.ConfigurationManager.GetSection("system.net/mailSettings/smtp"), Net.Configuration.SmtpSection)
+            Using Client As New Net.Mail.SmtpClient(Settings.Network.Host) With {.DeliveryMethod = Settings.DeliveryMethod}
+                If Client.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.SpecifiedPickupDirectory Then
+                    Client.PickupDirectoryLocation = IO.Directory.CreateDirectory(Settings.SpecifiedPickupDirectory.PickupDirectoryLocation).FullName
+                End If
+                If Mail.From Is Nothing Then Mail.From = New Net.Mail.MailAddress(Settings.From)
                 Client.Send(Mail)
             End Using
         End Using

@@ -47,12 +47,14 @@ Public Module Ui
     End Sub
 
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Visible).ToList()
+        For Each Box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.Tag Is Nothing).ToList()
+            Box.Tag = Answer
             SyncLock Messages
                 Messages.Add(CStr(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
             End SyncLock
             If OnMessage IsNot Nothing Then OnMessage()
-            Box.DialogResult = Answer
+            ' The box may belong to another thread's message loop (the program's own, in a start test).
+            Box.BeginInvoke(Sub() Box.DialogResult = Answer)
         Next
         For Each Dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType.Name = "SettingsDialog" AndAlso f.Visible).ToList()
             Dim Boxes = Dialog.Controls.OfType(Of TextBox)().ToList()
