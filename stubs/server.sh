@@ -5,7 +5,7 @@
 set -e
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb libgdiplus postgresql unixodbc odbc-postgresql; do
+for p in mono-complete xvfb xauth libgdiplus postgresql unixodbc odbc-postgresql; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
