@@ -68,6 +68,7 @@ Module Main
 
     Private Sub SplashTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles SplashTimer.Tick
         If System.Windows.Forms.Application.OpenForms.OfType(Of frmMelbeLia)().Any(Function(f) f.Visible) Then
+            ' Disposed, not closed: under a message box that the main window shows at once, Close leaves it open.
             SplashTimer.Dispose()
             Splash.Dispose()
         End If
