@@ -22,8 +22,8 @@ Friend Class RowsWindow
         Grid.DataSource = Table
         Grid.ReadOnly = TableName Is Nothing
         Grid.AllowUserToAddRows = TableName IsNot Nothing
-        Grid.DefaultCellStyle.BackColor = Technical.GridColors.Color("GridBackColor", "White")
-        Grid.AlternatingRowsDefaultCellStyle.BackColor = Technical.GridColors.Color("GridAlternatingBackColor", "WhiteSmoke")
+        Grid.DefaultCellStyle.BackColor = Technical.GridColors.Color("GridBackColor")
+        Grid.AlternatingRowsDefaultCellStyle.BackColor = Technical.GridColors.Color("GridAlternatingBackColor")
         Controls.Add(Grid)
         If TableName IsNot Nothing Then
             Dim Save As New Button With {.Name = "Save", .Text = "&Save", .Dock = DockStyle.Bottom}
@@ -284,13 +284,15 @@ Namespace Technical
     ''' <summary>The shared window's grid colours, kept in the registry.</summary>
     Public Class GridColors
 
-        Friend Shared Function Color(ByVal Name As String, ByVal [Default] As String) As Color
-            Return ColorTranslator.FromHtml(Registry.GetRegSetting(jmSettingType.String, Registry.SettingsKey, Name, [Default]))
+        Private Shared ReadOnly Names() As String = {"GridBackColor", "GridAlternatingBackColor"}
+        Private Shared ReadOnly Defaults() As String = {"White", "WhiteSmoke"}
+
+        Friend Shared Function Color(ByVal Name As String) As Color
+            Return ColorTranslator.FromHtml(Registry.GetRegSetting(jmSettingType.String, Registry.SettingsKey, Name, Defaults(Array.IndexOf(Names, Name))))
         End Function
 
         Public Shared Sub Edit()
-            EditSettings("Grid Display Settings", {"GridBackColor", "GridAlternatingBackColor"},
-                         {Registry.GetRegSetting(jmSettingType.String, Registry.SettingsKey, "GridBackColor", "White"), Registry.GetRegSetting(jmSettingType.String, Registry.SettingsKey, "GridAlternatingBackColor", "WhiteSmoke")})
+            EditSettings("Grid Display Settings", Names, Names.Select(Function(n) ColorTranslator.ToHtml(Color(n))).ToArray())
         End Sub
 
     End Class
@@ -326,13 +328,14 @@ Public Class Updater
     <MethodImpl(MethodImplOptions.NoInlining)>
     Public Shared Sub Update(ByVal Folder As String, ByVal EXEName As String, ByVal Version As String, ByVal Interactive As Boolean, ByVal Silent As Boolean, ByVal Force As Boolean, ByVal Restart As Boolean)
         Dim Program = Assembly.GetCallingAssembly().GetName()
-        Dim Found = IO.Path.Combine(If(Folder, UpdateFolder), If(EXEName, Program.Name) & ".exe")
+        Folder = If(Folder, UpdateFolder)
+        Dim Found = IO.Path.Combine(Folder, If(EXEName, Program.Name) & ".exe")
         Dim Installed = If(Version Is Nothing, Program.Version, New Version(Version))
         Dim Message As String
         If Not IO.File.Exists(Found) Then
-            Message = "No update was found in " & If(Folder, UpdateFolder) & "."
+            Message = "No update was found in " & Folder & "."
         ElseIf AssemblyName.GetAssemblyName(Found).Version > Installed Then
-            Message = "Version " & AssemblyName.GetAssemblyName(Found).Version.ToString(3) & " is available in " & If(Folder, UpdateFolder) & "."
+            Message = "Version " & AssemblyName.GetAssemblyName(Found).Version.ToString(3) & " is available in " & Folder & "."
         Else
             Message = "Version " & Installed.ToString(3) & " is up to date."
         End If
