@@ -163,16 +163,22 @@ Namespace Connection
             Table.Load(Rd)
         End Sub
 
+        ''' <summary>The column's value, looked up once; Nothing for a null.</summary>
+        Private Function ColumnValue(ByVal Column As String) As Object
+            Dim v = Rd(Column)
+            Return If(IsDBNull(v), Nothing, v)
+        End Function
+
         Public Function GetString(ByVal Column As String) As String
-            Return If(IsDBNull(Rd(Column)), "", CStr(Rd(Column)))
+            Return If(CStr(ColumnValue(Column)), "")
         End Function
 
         Public Function GetShort(ByVal Column As String) As Short
-            Return If(IsDBNull(Rd(Column)), 0S, CShort(Rd(Column)))
+            Return CShort(ColumnValue(Column))
         End Function
 
         Public Function GetInteger(ByVal Column As String) As Integer
-            Return If(IsDBNull(Rd(Column)), 0, CInt(Rd(Column)))
+            Return CInt(ColumnValue(Column))
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
