@@ -69,8 +69,9 @@ Friend Class frmMelbeLia
             End Using
         Catch ex As Exception
             ReportException(ex)
-            ' If the security read fails, the main window closes instead of continuing with flags
-            ' that were never loaded.
+            ' If the security read fails, no flag of a previous user is kept, and the main window
+            ' closes; the login handler stops there.
+            ReDim UserSecurityFlags(100)
             Close()
         End Try
 
@@ -410,9 +411,10 @@ Friend Class frmMelbeLia
                 UserIsLoggedIn = True
                 Me.UserID = signon.LoginBox.UserID
                 ' Both workers start before the timer is enabled further down, so the first
-                ' pending-task count does not wait for a tick.
-                bgSyncTables.RunWorkerAsync()
-                bckWorkerPendingTasks.RunWorkerAsync()
+                ' pending-task count does not wait for a tick. Each starts only when idle: one still
+                ' busy from before a sign-off goes on, and RunWorkerAsync would throw.
+                If Not bgSyncTables.IsBusy Then bgSyncTables.RunWorkerAsync()
+                If Not bckWorkerPendingTasks.IsBusy Then bckWorkerPendingTasks.RunWorkerAsync()
                 OBVOTIX.FormFunctions.UpdateStatusLabel(signon.StatusLabel, "Setting up session settings...")
                 signon.Database = AS400
                 ' DEFSFT is propagated on every login, before and apart from the forced or passive
@@ -441,6 +443,7 @@ Friend Class frmMelbeLia
                 ' This must come before SecureMenus, which reads UserSecurityGroup and
                 ' UserSecurityFlags.
                 RefreshUserInformation()
+                If IsDisposed Then Exit Sub
                 UpdateStatus("Securing menus...")
                 HasJudiciIntegratedAccess = OBVOTIX.RtvPgmAutMethod.RetrieveProgramAuth("JIADEF")
                 SecureMenus()
@@ -492,9 +495,9 @@ Friend Class frmMelbeLia
                 Do While rs.Read
                     If rs.GetString("LAWNAM").Trim <> rs.GetString("SECNAM").Trim Then
                         ' Only lawyers whose LAWNAM differs from SECNAM after trimming are queued.
-                        ' If LAWRGS repeats, Add throws, and the empty Catch then ends the whole
-                        ' sync with no message.
-                        LawyerRegNumbersAndNames.Add(rs.GetInteger("LAWRGS"), rs.GetString("LAWNAM"))
+                        ' LAWRGS repeats when several users share it; it is queued once, and its
+                        ' update covers them all.
+                        LawyerRegNumbersAndNames(rs.GetInteger("LAWRGS")) = rs.GetString("LAWNAM")
                     End If
                 Loop
             End Using
@@ -610,14 +613,14 @@ Friend Class frmMelbeLia
 
                            End Sub)
 
-                    'If the number of pending tasks is greater than previously shown AND a minute has elapsed then play sound.
+                    'If the number of pending tasks shown (at most 99) is greater than previously shown AND a minute has elapsed then play sound.
                     SoundIsDue = (Now - LastNotification).TotalMinutes >= 1 And mnuAppPreferencesTaskNotificationSound.Checked
                     ' The very first check after the form starts never plays a sound, so the
                     ' existing backlog does not trigger it.
                     If HasCheckedBefore Then
                         ' This must run before the badge content is overwritten further down,
                         ' because it compares the previous count shown with the new count.
-                        If SoundIsDue AndAlso IsNumeric(bdgTaskAssigned.BadgeContent.ToString) AndAlso CInt(bdgTaskAssigned.BadgeContent.ToString) < intPendingTasksCount Then
+                        If SoundIsDue AndAlso IsNumeric(bdgTaskAssigned.BadgeContent.ToString) AndAlso CInt(bdgTaskAssigned.BadgeContent.ToString) < Math.Min(intPendingTasksCount, 99) Then
                             LastNotification = Now
                             bdgTaskAssigned.PlayNotificationSound()
                         End If
