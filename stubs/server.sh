@@ -12,7 +12,10 @@ if [ -n "$need" ]; then
   apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q $need
 fi
 ver=$(ls /etc/postgresql | sort -n | tail -1)
-pg_ctlcluster "$ver" main start 2>/dev/null || pg_ctlcluster "$ver" main status >/dev/null
+if ! pg_lsclusters -h "$ver" main | grep -qw online; then
+  rm -f /var/run/postgresql/.s.PGSQL.*.lock   # left by a server that was killed; its PID may be reused
+  pg_ctlcluster "$ver" main start
+fi
 psql_() { su postgres -c "psql -v ON_ERROR_STOP=1 -q $*"; }
 psql_ "-tc \"Select 1 From pg_roles Where rolname='pdadmin'\"" | grep -q 1 || psql_ "-c \"Create Role pdadmin Login Superuser Password 'pdadmin'\""
 psql_ "-tc \"Select 1 From pg_database Where datname='pdjims'\"" | grep -q 1 || psql_ "-c \"Create Database pdjims Owner pdadmin\""
