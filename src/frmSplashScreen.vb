@@ -11,7 +11,7 @@ Public NotInheritable Class frmSplashScreen
     Private fontPtr As IntPtr
     Private fontLength As Integer
 
-    Private Sub frmSplashScreen1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmSplashScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' Load the custom font from reference and use it 
         Dim customFont = LoadFontFromResources()
@@ -26,7 +26,7 @@ Public NotInheritable Class frmSplashScreen
         lblApplicationTitle.Text = OBVOTIX.App.App.Title
 
         'Append the version information to the text set into the lblVersion label at design time.
-        lblVersion.Text &= CType(OBVOTIX.App.App.InstalledVersionString, String)
+        lblVersion.Text &= OBVOTIX.App.App.InstalledVersionString
 
     End Sub
 
@@ -41,10 +41,10 @@ Public NotInheritable Class frmSplashScreen
         ' The brush runs from the right edge to the origin, so dark gray is on the right. For a
         ' width of 496 it spans x=496 to x=0.
         Dim topRight As New Point(Me.ClientSize.Width, 0)
-        Dim leftBottom As New Point(0, 0)
+        Dim topLeft As New Point(0, 0)
 
         ' Use using block for automatic disposal of LinearGradientBrush
-        Using bgBrush As New LinearGradientBrush(topRight, leftBottom, Color.DarkGray, Color.LightGray)
+        Using bgBrush As New LinearGradientBrush(topRight, topLeft, Color.DarkGray, Color.LightGray)
             e.Graphics.FillRectangle(bgBrush, Me.ClientRectangle)
         End Using
     End Sub
