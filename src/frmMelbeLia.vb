@@ -484,7 +484,7 @@ Friend Class frmMelbeLia
         Dim intTempQtyLeft As Integer
         Dim intThreadTakeQty As Integer
         Dim intSkipQty As Integer
-        Dim intControls As Integer
+        Dim intThread As Integer
 
         Try
 
@@ -518,7 +518,7 @@ Friend Class frmMelbeLia
                     intTakeQty = Math.Floor(LawyerRegNumbersAndNames.Count / 10)
                     intTempQtyLeft = LawyerRegNumbersAndNames.Count Mod 10
                     'Iterate 10 times.
-                    For intControls = 0 To 9
+                    For intThread = 0 To 9
                         'Spread the extra quantities across the threads (this number will be less than the number of threads).
                         If intTempQtyLeft > 0 Then
                             intThreadTakeQty = intTakeQty + 1
@@ -528,7 +528,7 @@ Friend Class frmMelbeLia
                         End If
 
                         'Create a thread containing a function.
-                        Dim LawyerBatch As List(Of KeyValuePair(Of Integer, String)) = Linq.Enumerable.ToList(LawyerRegNumbersAndNames).GetRange(intSkipQty, intThreadTakeQty)
+                        Dim LawyerBatch As List(Of KeyValuePair(Of Integer, String)) = LawyerRegNumbersAndNames.ToList().GetRange(intSkipQty, intThreadTakeQty)
                         ' LawyerBatch is declared inside the loop body, so each lambda captures
                         ' its own batch and not the last one built.
                         Dim ThreadLinqFunction As System.Threading.ThreadStart = Sub()
@@ -553,7 +553,7 @@ Friend Class frmMelbeLia
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub bckWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bckWorkerPendingTasks.DoWork
+    Private Sub bckWorkerPendingTasks_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bckWorkerPendingTasks.DoWork
 
         ' Static locals survive between worker runs, which limits the sound to at most once a
         ' minute. They are not reset at sign-off.
