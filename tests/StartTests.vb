@@ -1,6 +1,6 @@
 Imports System.Threading
 
-''' <summary>The build's jobs: the start, the unreachable server, File > Exit and What is new.</summary>
+''' <summary>The start, the unreachable server, File > Exit and What is new.</summary>
 Public Class StartTests
 
     <Fact>
